@@ -61,8 +61,8 @@ Public Class frmCapture
         SrceenRect = Screen.PrimaryScreen.Bounds
         Dim bmp As Bitmap = New Bitmap(SrceenRect.Width, SrceenRect.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Using g As Graphics = Graphics.FromImage(bmp)
-            g.CopyFromScreen(SrceenRect.X, SrceenRect.Y, 0, 0, SrceenRect.Size, CopyPixelOperation.SourceCopy)
             Try
+                g.CopyFromScreen(SrceenRect.X, SrceenRect.Y, 0, 0, SrceenRect.Size, CopyPixelOperation.SourceCopy)
             Catch ex As Exception
                 bolError = True
             End Try
@@ -88,10 +88,17 @@ Public Class frmCapture
         Application.DoEvents()
 
         'ビットマップデータを取得
-        bmp = CaptureActiveWindow()
+        Try
+            bmp = CaptureActiveWindow()
+        Catch ex As Exception
+            bolError = True
+        End Try
 
-        Clipboard.Clear()
-        Clipboard.SetImage(bmp)
+        If bolError Then
+        Else
+            Clipboard.Clear()
+            Clipboard.SetImage(bmp)
+        End If
 
         Me.Visible = True
         Application.DoEvents()
@@ -163,34 +170,34 @@ Public Class frmCapture
             Do
                 Try
                     'ファイルから読む
-                    Dim sr1 As New IO.StreamReader(strFileName)
-                    Do
-                        '1行読込み
-                        strGotLine = sr1.ReadLine()
-                        ' In VB a Nothing string equals "", so the end-of-file read lands here
-                        ' before the loop test stops it.
-                        If strGotLine = "" Then
-                            '何もしない
-                        Else
-                            '項目の読込み
-                            intScan = InStr(strGotLine, ":")
-                            ' Lines without a colon, such as the dashed separators, are skipped.
-                            If intScan > 0 Then
-                                ' The item name keeps its colon, so it is compared as "CHKPAINT:".
-                                strItemName = Mid(strGotLine, 1, intScan)
-                                'データの取り出し
-                                dblNumData = basComm.pcNumeric(Mid(strGotLine, intScan + 1))
-                                strStringData = basComm.pIn2String(Mid(strGotLine, intScan + 1), False, "", False)
-                                'Boolean つまり Bln は比較して
-                                If UCase(strStringData) = "TRUE" Then bolBln = True Else bolBln = False
+                    Using sr1 As New IO.StreamReader(strFileName)
+                        Do
+                            '1行読込み
+                            strGotLine = sr1.ReadLine()
+                            ' In VB a Nothing string equals "", so the end-of-file read lands here
+                            ' before the loop test stops it.
+                            If strGotLine = "" Then
+                                '何もしない
+                            Else
+                                '項目の読込み
+                                intScan = InStr(strGotLine, ":")
+                                ' Lines without a colon, such as the dashed separators, are skipped.
+                                If intScan > 0 Then
+                                    ' The item name keeps its colon, so it is compared as "CHKPAINT:".
+                                    strItemName = Mid(strGotLine, 1, intScan)
+                                    'データの取り出し
+                                    dblNumData = basComm.pcNumeric(Mid(strGotLine, intScan + 1))
+                                    strStringData = basComm.pIn2String(Mid(strGotLine, intScan + 1), False, "", False)
+                                    'Boolean つまり Bln は比較して
+                                    If UCase(strStringData) = "TRUE" Then bolBln = True Else bolBln = False
 
-                                If strItemName = "CHKPAINT:" Then
-                                    Me.ChkPaint.Checked = bolBln
+                                    If strItemName = "CHKPAINT:" Then
+                                        Me.ChkPaint.Checked = bolBln
+                                    End If
                                 End If
                             End If
-                        End If
-                    Loop Until strGotLine Is Nothing
-                    sr1.Close()
+                        Loop Until strGotLine Is Nothing
+                    End Using
                 Catch ex As Exception
                     strErrMess = "ファイルからのデータ取得エラー"
                 End Try
@@ -205,12 +212,12 @@ Public Class frmCapture
                 If IO.File.Exists(strFileName) Then Exit Function
             End If
 
-            Dim sw1 As New IO.StreamWriter(strFileName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
             Try
-                sw1.WriteLine("-------------------")
-                sw1.Write("CHKPAINT:" & Me.ChkPaint.Checked.ToString & vbCrLf)
-                sw1.WriteLine("-------------------")
-                sw1.Close()
+                Using sw1 As New IO.StreamWriter(strFileName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
+                    sw1.WriteLine("-------------------")
+                    sw1.Write("CHKPAINT:" & Me.ChkPaint.Checked.ToString & vbCrLf)
+                    sw1.WriteLine("-------------------")
+                End Using
             Catch e As MissingMethodException
                 strErrMess = e.Message
             Catch ex As Exception

@@ -44,7 +44,8 @@ Public Class frmCaptureTests
         frmOther.Show()
         frmOther.Activate()
         Dim dteEnd As Date = Now.AddSeconds(5)
-        Do While Form.ActiveForm IsNot frmOther AndAlso Now < dteEnd
+        Dim dteShown As Date = Now.AddSeconds(0.5)
+        Do While (Form.ActiveForm IsNot frmOther OrElse Now < dteShown) AndAlso Now < dteEnd
             Application.DoEvents()
         Loop
         Dim bmp As Bitmap = frm.CaptureActiveWindow()
