@@ -49,7 +49,7 @@ Public Class frmCapture
 
     '画面全体
     Private Sub CmdAll_Click(sender As Object, e As EventArgs) Handles CmdAll.Click
-        Dim SrceenRect As Rectangle
+        Dim ScreenRect As Rectangle
         Dim bolError As Boolean = False   '成否
 
         ' Hide this topmost form and let the hide be processed before copying, so the tool itself
@@ -58,11 +58,11 @@ Public Class frmCapture
         Application.DoEvents()
 
         ' Only the primary monitor is copied. Other monitors are not part of the image.
-        SrceenRect = Screen.PrimaryScreen.Bounds
-        Dim bmp As Bitmap = New Bitmap(SrceenRect.Width, SrceenRect.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        ScreenRect = Screen.PrimaryScreen.Bounds
+        Dim bmp As Bitmap = New Bitmap(ScreenRect.Width, ScreenRect.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Using g As Graphics = Graphics.FromImage(bmp)
             Try
-                g.CopyFromScreen(SrceenRect.X, SrceenRect.Y, 0, 0, SrceenRect.Size, CopyPixelOperation.SourceCopy)
+                g.CopyFromScreen(ScreenRect.X, ScreenRect.Y, 0, 0, ScreenRect.Size, CopyPixelOperation.SourceCopy)
             Catch ex As Exception
                 bolError = True
             End Try
