@@ -234,8 +234,7 @@ Public Class frmCapture
         Try
             System.Diagnostics.Process.Start("mspaint.exe")
         Catch ex As Exception
-            Dim strMessage As String = "MSPaint起動に失敗しました."
-            MsgBox(strMessage, MsgBoxStyle.Critical, "確認")
+            MsgBox("MSPaint起動に失敗しました.", MsgBoxStyle.Critical, "確認")
         End Try
     End Sub
 
